@@ -6,7 +6,7 @@
 Imports System.Xml.Serialization
 Imports System.IO
 
-Public Module Mod_NetTools
+Public Module Mod_Settings
     'Saved Settings Structure/Variables
     Public Structure SavedSettings
         ''' <summary>
