@@ -65,10 +65,9 @@ Public Class frm_Main
                     Try
                         ' Every program is started with -Silent; what that switch does is decided
                         ' by the launched program.
-                        Dim Args As String = "-Silent"
                         Dim si As New ProcessStartInfo
                         si.FileName = PathFile & "\PrileMex_GameManager.exe"
-                        si.Arguments = Args
+                        si.Arguments = "-Silent"
                         ' A failure to start is caught, so the remaining checked programs are
                         ' still tried; the error box waits for OK before continuing.
                         Process.Start(si)
@@ -100,10 +99,9 @@ Public Class frm_Main
 
                 If IO.File.Exists(PathFile & "\PrileMex_GameEngine.exe") And PathFile <> "" Then
                     Try
-                        Dim Args As String = "-Silent"
                         Dim si As New ProcessStartInfo
                         si.FileName = PathFile & "\PrileMex_GameEngine.exe"
-                        si.Arguments = Args
+                        si.Arguments = "-Silent"
                         Process.Start(si)
 
                     Catch ex As Exception
@@ -133,10 +131,9 @@ Public Class frm_Main
 
                 If IO.File.Exists(PathFile & "\GameDash.exe") And PathFile <> "" Then
                     Try
-                        Dim Args As String = "-Silent"
                         Dim si As New ProcessStartInfo
                         si.FileName = PathFile & "\GameDash.exe"
-                        si.Arguments = Args
+                        si.Arguments = "-Silent"
                         Process.Start(si)
 
                     Catch ex As Exception
@@ -164,10 +161,9 @@ Public Class frm_Main
 
                 If IO.File.Exists(PathFile & "\GameVibe.exe") And PathFile <> "" Then
                     Try
-                        Dim Args As String = "-Silent"
                         Dim si As New ProcessStartInfo
                         si.FileName = PathFile & "\GameVibe.exe"
-                        si.Arguments = Args
+                        si.Arguments = "-Silent"
                         Process.Start(si)
 
                     Catch ex As Exception
@@ -198,10 +194,9 @@ Public Class frm_Main
 
                 If IO.File.Exists(PathFile & "\VideoRidePlayer.exe") And PathFile <> "" Then
                     Try
-                        Dim Args As String = "-Silent"
                         Dim si As New ProcessStartInfo
                         si.FileName = PathFile & "\VideoRidePlayer.exe"
-                        si.Arguments = Args
+                        si.Arguments = "-Silent"
                         Process.Start(si)
 
                     Catch ex As Exception
