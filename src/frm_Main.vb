@@ -37,11 +37,11 @@ Public Class frm_Main
                 ' Game Manager and Game Engine both read the same PrileMex Path.ini. Each of the
                 ' five blocks repeats its own read, so a change to the file layout must be made in
                 ' all of them.
-                Dim PathPath As String = Environment.GetFolderPath( _
+                Dim IniPath As String = Environment.GetFolderPath( _
                         Environment.SpecialFolder.LocalApplicationData) & "\PrileMex\Path.ini"
                 Dim PathFile As String = ""
-                If IO.File.Exists(PathPath) Then
-                    Dim objReader As New IO.StreamReader(PathPath)
+                If IO.File.Exists(IniPath) Then
+                    Dim objReader As New IO.StreamReader(IniPath)
                     ' Path.ini is read as two lines: the first is skipped, and the second holds
                     ' the install folder once InstallPath= is removed (Replace removes it anywhere
                     ' in the line). For example, a second line of InstallPath=D:\Sim\PrileMex gives
@@ -83,11 +83,11 @@ Public Class frm_Main
 
                 ' Same steps as the Game Manager block, reading the same PrileMex Path.ini but
                 ' launching PrileMex_GameEngine.exe.
-                Dim PathPath As String = Environment.GetFolderPath( _
+                Dim IniPath As String = Environment.GetFolderPath( _
                         Environment.SpecialFolder.LocalApplicationData) & "\PrileMex\Path.ini"
                 Dim PathFile As String = ""
-                If IO.File.Exists(PathPath) Then
-                    Dim objReader As New IO.StreamReader(PathPath)
+                If IO.File.Exists(IniPath) Then
+                    Dim objReader As New IO.StreamReader(IniPath)
                     PathFile = objReader.ReadLine
                     PathFile = objReader.ReadLine.Replace("InstallPath=", "")
                     objReader.Close()
@@ -115,11 +115,11 @@ Public Class frm_Main
 
                 ' Game Dash keeps its own Path.ini in its own LocalApplicationData folder, read
                 ' with the same two-line layout.
-                Dim PathPath As String = Environment.GetFolderPath( _
+                Dim IniPath As String = Environment.GetFolderPath( _
                             Environment.SpecialFolder.LocalApplicationData) & "\GameDash\Path.ini"
                 Dim PathFile As String = ""
-                If IO.File.Exists(PathPath) Then
-                    Dim objReader As New IO.StreamReader(PathPath)
+                If IO.File.Exists(IniPath) Then
+                    Dim objReader As New IO.StreamReader(IniPath)
                     PathFile = objReader.ReadLine
                     PathFile = objReader.ReadLine.Replace("InstallPath=", "")
                     objReader.Close()
@@ -145,11 +145,11 @@ Public Class frm_Main
             'Check if GameVibe should start
             If chk_GameVibe.Checked = True Then
 
-                Dim PathPath As String = Environment.GetFolderPath( _
+                Dim IniPath As String = Environment.GetFolderPath( _
                         Environment.SpecialFolder.LocalApplicationData) & "\GameVibe\Path.ini"
                 Dim PathFile As String = ""
-                If IO.File.Exists(PathPath) Then
-                    Dim objReader As New IO.StreamReader(PathPath)
+                If IO.File.Exists(IniPath) Then
+                    Dim objReader As New IO.StreamReader(IniPath)
                     PathFile = objReader.ReadLine
                     PathFile = objReader.ReadLine.Replace("InstallPath=", "")
                     objReader.Close()
@@ -178,11 +178,11 @@ Public Class frm_Main
 
                 ' This is the last program in the order; the End that follows terminates the
                 ' process whether or not any launch succeeded.
-                Dim PathPath As String = Environment.GetFolderPath( _
+                Dim IniPath As String = Environment.GetFolderPath( _
                         Environment.SpecialFolder.LocalApplicationData) & "\VideoRidePlayer\Path.ini"
                 Dim PathFile As String = ""
-                If IO.File.Exists(PathPath) Then
-                    Dim objReader As New IO.StreamReader(PathPath)
+                If IO.File.Exists(IniPath) Then
+                    Dim objReader As New IO.StreamReader(IniPath)
                     PathFile = objReader.ReadLine
                     PathFile = objReader.ReadLine.Replace("InstallPath=", "")
                     objReader.Close()
